@@ -1,0 +1,18 @@
+' Stand-in for the mail client's add-in interface assembly (Extensibility), which can't be had here:
+' the interface that Connect implements and its two enums, with only the values that the code names.
+
+Public Interface IDTExtensibility2
+    Sub OnConnection(ByVal Application As Object, ByVal ConnectMode As ext_ConnectMode, ByVal AddInInst As Object, ByRef custom As System.Array)
+    Sub OnDisconnection(ByVal RemoveMode As ext_DisconnectMode, ByRef custom As System.Array)
+    Sub OnAddInsUpdate(ByRef custom As System.Array)
+    Sub OnStartupComplete(ByRef custom As System.Array)
+    Sub OnBeginShutdown(ByRef custom As System.Array)
+End Interface
+
+Public Enum ext_ConnectMode
+    ext_cm_Startup = 1
+End Enum
+
+Public Enum ext_DisconnectMode
+    ext_dm_HostShutdown = 0
+End Enum
