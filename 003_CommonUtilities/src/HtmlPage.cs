@@ -6,19 +6,20 @@ namespace Common.Utilities {
     public class HtmlPage {
 
         public static string read(string url) {
-            WebClient wc = new WebClient();
-            Stream ss = wc.OpenRead(url);
-            StreamReader sr = new StreamReader(ss);
+            using(WebClient wc = new WebClient())
+            using(Stream ss = wc.OpenRead(url)) {
+                StreamReader sr = new StreamReader(ss);
 
-            string line = sr.ReadLine();
-            string ret = line;
-            while(line != null) {
-                line = sr.ReadLine();
-                ret += line;
+                string line = sr.ReadLine();
+                string ret = line;
+                while(line != null) {
+                    line = sr.ReadLine();
+                    ret += line;
+                }
+
+                ss.Close();
+                return ret;
             }
-
-            ss.Close();
-            return ret;
         }
     }
 }

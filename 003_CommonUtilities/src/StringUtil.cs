@@ -72,7 +72,8 @@ namespace Common.Utilities {
 				string[] names=val.Split('+');
 				bool nullval=false;
 				for(int i=0; i<names.Length;i++) {
-					string current=values[names[i]];
+					string current;
+					values.TryGetValue(names[i], out current);
 					if(current==null || current.Length==0) nullval=true; 
 				}
 				int i_end=format.IndexOf("}", i_start+1);
@@ -97,7 +98,7 @@ namespace Common.Utilities {
 			if(querystring != null) { 
 				querystrings = "?"; 
 				foreach(string fkey in querystring.Keys) { 
-					querystrings += fkey + "=" + querystring.Get(fkey) + "&"; 
+					querystrings += fkey + "=" + Uri.EscapeDataString(notnull(querystring.Get(fkey))) + "&"; 
 				} 
 			} 
 			Uri postUrl = new Uri(url+querystrings); 
@@ -125,25 +126,27 @@ namespace Common.Utilities {
 			// Build the trailing boundary string as a byte array 
 			// ensuring the boundary appears on a line by itself 
 			byte[] boundaryBytes =Encoding.ASCII.GetBytes("\r\n--" + boundary + "\r\n"); 
-			FileStream fileStream = new FileStream(uploadfileName, 
-				FileMode.Open, FileAccess.Read); 
-			long length = postHeaderBytes.Length + fileStream.Length + 
-				boundaryBytes.Length; 
-			webrequest.ContentLength = length; 
-			Stream requestStream = webrequest.GetRequestStream(); 
-			// Write out our post header 
-			requestStream.Write(postHeaderBytes, 0, postHeaderBytes.Length); 
-			// Write out the file contents 
-			byte[] buffer = new Byte[checked((uint)Math.Min(65536,(int)fileStream.Length))]; 
-			int bytesRead = 0;
-			while( (bytesRead = fileStream.Read(buffer, 0, buffer.Length)) != 0 ) 
-				requestStream.Write(buffer, 0, bytesRead); 
-			// Write out the trailing boundary 
-			requestStream.Write(boundaryBytes, 0, boundaryBytes.Length); 
-			WebResponse responce = webrequest.GetResponse(); 
-			Stream s = responce.GetResponseStream(); 
-			StreamReader sr = new StreamReader(s); 
-			return sr.ReadToEnd(); 
+			using(FileStream fileStream = new FileStream(uploadfileName, 
+				FileMode.Open, FileAccess.Read)) { 
+				long length = postHeaderBytes.Length + fileStream.Length + 
+					boundaryBytes.Length; 
+				webrequest.ContentLength = length; 
+				using(Stream requestStream = webrequest.GetRequestStream()) { 
+					// Write out our post header 
+					requestStream.Write(postHeaderBytes, 0, postHeaderBytes.Length); 
+					// Write out the file contents 
+					byte[] buffer = new Byte[checked((uint)Math.Min(65536,(int)fileStream.Length))]; 
+					int bytesRead = 0;
+					while( (bytesRead = fileStream.Read(buffer, 0, buffer.Length)) != 0 ) 
+						requestStream.Write(buffer, 0, bytesRead); 
+					// Write out the trailing boundary 
+					requestStream.Write(boundaryBytes, 0, boundaryBytes.Length); 
+				} 
+			} 
+			using(WebResponse responce = webrequest.GetResponse()) 
+			using(Stream s = responce.GetResponseStream()) 
+			using(StreamReader sr = new StreamReader(s)) 
+				return sr.ReadToEnd(); 
 		} 
 		#endregion
 	}

@@ -65,6 +65,7 @@ public class HttpTests
         });
 
         Assert.Equal("stored", answer);
+        new FileStream(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose();
         Assert.Equal("POST", received.HttpMethod);
         Assert.Equal("/upload?user=ada&", received.Url.PathAndQuery);
         Assert.Equal("session=s1", received.Headers["Cookie"]);

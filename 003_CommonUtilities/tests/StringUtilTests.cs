@@ -36,5 +36,8 @@ public class StringUtilTests
         values["first"] = null;
         values["city"] = "London";
         Assert.Equal("Dear Lovelace of London.", StringUtil.formatString(format, values));
+
+        values.Remove("city");
+        Assert.Equal("Dear Lovelace.", StringUtil.formatString(format, values));
     }
 }
