@@ -422,7 +422,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExplorerBeforeViewSwitch", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExplorerBeforeViewSwitch(bStrNewView, ref pVarCancel);
+            ocx.ExplorerBeforeViewSwitch(bStrNewView, ref pVarCancel);
         }
 
         public virtual void ExplorerViewSwitch()
@@ -432,7 +432,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExplorerViewSwitch", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExplorerViewSwitch();
+            ocx.ExplorerViewSwitch();
         }
 
         public virtual void ExplorerSelectionChange()
@@ -442,7 +442,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExplorerSelectionChange", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExplorerSelectionChange();
+            ocx.ExplorerSelectionChange();
         }
 
         public virtual void ExplorerActivate()
@@ -452,7 +452,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExplorerActivate", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExplorerActivate();
+            ocx.ExplorerActivate();
         }
 
         public virtual void RefreshFieldRegistry(FR_REFRESHOPTIONS fro)
@@ -462,7 +462,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("RefreshFieldRegistry", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).RefreshFieldRegistry(fro);
+            ocx.RefreshFieldRegistry(fro);
         }
 
         public virtual void GoToDate(string newDate)
@@ -472,7 +472,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("GoToDate", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).GoToDate(newDate);
+            ocx.GoToDate(newDate);
         }
 
         public virtual void SetDesignMode()
@@ -482,7 +482,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("SetDesignMode", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).SetDesignMode();
+            ocx.SetDesignMode();
         }
 
         public virtual void SaveView(string viewName)
@@ -492,7 +492,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("SaveView", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).SaveView(viewName);
+            ocx.SaveView(viewName);
         }
 
         public virtual void AddressMeeting(object pdispContainer)
@@ -502,7 +502,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("AddressMeeting", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-           ((IViewCtl)(ocx)).AddressMeeting(pdispContainer);
+            ocx.AddressMeeting(pdispContainer);
         }
 
         public virtual void AddressMessage(object pdispContainer)
@@ -512,7 +512,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("AddressMessage", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).AddressMessage(pdispContainer);
+            ocx.AddressMessage(pdispContainer);
         }
 
         public virtual void NewDistributionList()
@@ -522,7 +522,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewDistributionList", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewDistributionList();
+            ocx.NewDistributionList();
         }
 
         public virtual void NewNote()
@@ -532,7 +532,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewNote", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewNote();
+            ocx.NewNote();
         }
 
         public virtual void OpenSharedDefaultFolder(string bstrRecipient, OlxDefaultFolders folderType)
@@ -542,7 +542,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("OpenSharedDefaultFolder", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).OpenSharedDefaultFolder(bstrRecipient, folderType);
+            ocx.OpenSharedDefaultFolder(bstrRecipient, folderType);
         }
 
         public virtual void MarkAsUnread()
@@ -552,7 +552,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("MarkAsUnread", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).MarkAsUnread();
+            ocx.MarkAsUnread();
         }
 
         public virtual void MarkAsRead()
@@ -562,7 +562,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("MarkAsRead", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).MarkAsRead();
+            ocx.MarkAsRead();
         }
 
         public virtual void SendAndReceive()
@@ -572,7 +572,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("SendAndReceive", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).SendAndReceive();
+            ocx.SendAndReceive();
         }
 
         public virtual void SynchFolder()
@@ -582,7 +582,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("SynchFolder", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).SynchFolder();
+            ocx.SynchFolder();
         }
 
         public virtual void AddToPFFavorites()
@@ -592,7 +592,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("AddToPFFavorites", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).AddToPFFavorites();
+            ocx.AddToPFFavorites();
         }
 
         public virtual void ExpandGroup()
@@ -602,7 +602,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExpandGroup", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExpandGroup();
+            ocx.ExpandGroup();
         }
 
         public virtual void CollapseGroup()
@@ -612,7 +612,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("CollapseGroup", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).CollapseGroup();
+            ocx.CollapseGroup();
         }
 
         public virtual void ExpandAllGroups()
@@ -622,7 +622,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ExpandAllGroups", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ExpandAllGroups();
+            ocx.ExpandAllGroups();
         }
 
         public virtual void CollapseAllGroups()
@@ -632,7 +632,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("CollapseAllGroups", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).CollapseAllGroups();
+            ocx.CollapseAllGroups();
         }
 
         public virtual void ShowFields()
@@ -642,7 +642,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ShowFields", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ShowFields();
+            ocx.ShowFields();
         }
 
         public virtual void GroupBy()
@@ -652,7 +652,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("GroupBy", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).GroupBy();
+            ocx.GroupBy();
         }
 
         public virtual void Sort()
@@ -662,7 +662,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Sort", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Sort();
+            ocx.Sort();
         }
 
         public virtual void CustomizeView()
@@ -672,7 +672,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("CustomizeView", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).CustomizeView();
+            ocx.CustomizeView();
         }
 
         public virtual void NewJournalEntry()
@@ -682,7 +682,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewJournalEntry", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewJournalEntry();
+            ocx.NewJournalEntry();
         }
 
         public virtual void NewContact()
@@ -692,7 +692,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewContact", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewContact();
+            ocx.NewContact();
         }
 
         public virtual void NewTaskRequest()
@@ -702,7 +702,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewTaskRequest", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewTaskRequest();
+            ocx.NewTaskRequest();
         }
 
         public virtual void NewTask()
@@ -712,7 +712,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewTask", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewTask();
+            ocx.NewTask();
         }
 
         public virtual void NewMeetingRequest()
@@ -722,7 +722,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewMeetingRequest", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewMeetingRequest();
+            ocx.NewMeetingRequest();
         }
 
         public virtual void NewAppointment()
@@ -732,7 +732,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewAppointment", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewAppointment();
+            ocx.NewAppointment();
         }
 
         public virtual void NewPost()
@@ -742,7 +742,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewPost", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewPost();
+            ocx.NewPost();
         }
 
         public virtual void NewMessage()
@@ -752,7 +752,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewMessage", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewMessage();
+            ocx.NewMessage();
         }
 
         public virtual void NewForm()
@@ -762,7 +762,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewForm", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewForm();
+            ocx.NewForm();
         }
 
         public virtual void MoveItem()
@@ -772,7 +772,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("MoveItem", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).MoveItem();
+            ocx.MoveItem();
         }
 
         public virtual void AddressBook()
@@ -782,7 +782,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("AddressBook", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).AddressBook();
+            ocx.AddressBook();
         }
 
         public virtual void AdvancedFind()
@@ -792,7 +792,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("AdvancedFind", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).AdvancedFind();
+            ocx.AdvancedFind();
         }
 
         public virtual void Delete()
@@ -802,7 +802,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Delete", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Delete();
+            ocx.Delete();
         }
 
         public virtual void GoToToday()
@@ -812,7 +812,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("GoToToday", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).GoToToday();
+            ocx.GoToToday();
         }
 
         public virtual void MarkAllAsRead()
@@ -822,7 +822,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("MarkAllAsRead", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).MarkAllAsRead();
+            ocx.MarkAllAsRead();
         }
 
         public virtual void Categories()
@@ -832,7 +832,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Categories", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Categories();
+            ocx.Categories();
         }
 
         public virtual void ForceUpdate()
@@ -842,7 +842,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ForceUpdate", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ForceUpdate();
+            ocx.ForceUpdate();
         }
 
         public virtual void FlagItem()
@@ -852,7 +852,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("FlagItem", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).FlagItem();
+            ocx.FlagItem();
         }
 
         public virtual void PrintItem()
@@ -862,7 +862,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("PrintItem", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).PrintItem();
+            ocx.PrintItem();
         }
 
         public virtual void SaveAs()
@@ -872,7 +872,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("SaveAs", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).SaveAs();
+            ocx.SaveAs();
         }
 
         public virtual void NewOfficeDocument()
@@ -882,7 +882,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewOfficeDocument", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewOfficeDocument();
+            ocx.NewOfficeDocument();
         }
 
         public virtual void NewDefaultItem()
@@ -892,7 +892,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("NewDefaultItem", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).NewDefaultItem();
+            ocx.NewDefaultItem();
         }
 
         public virtual void ReplyInFolder()
@@ -902,7 +902,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ReplyInFolder", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ReplyInFolder();
+            ocx.ReplyInFolder();
         }
 
         public virtual void Forward()
@@ -912,7 +912,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Forward", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Forward();
+            ocx.Forward();
         }
 
         public virtual void ReplyAll()
@@ -922,7 +922,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("ReplyAll", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).ReplyAll();
+            ocx.ReplyAll();
         }
 
         public virtual void Reply()
@@ -932,7 +932,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Reply", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Reply();
+            ocx.Reply();
         }
 
         public virtual void Open()
@@ -942,7 +942,7 @@ namespace AxMicrosoft.Office.Interop.OutlookViewCtl
                 throw new AxHost.InvalidActiveXStateException("Open", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
 
-            ((IViewCtl)(ocx)).Open();
+            ocx.Open();
         }
 
         private AxViewCtlEventMulticaster eventMulticaster;
