@@ -1,9 +1,7 @@
-using Common.Utilities;
 using log4net;
 using log4net.Appender;
 using log4net.Config;
 using log4net.Layout;
-using Microsoft.Win32;
 using System;
 using System.Diagnostics;
 using System.IO;
@@ -33,7 +31,7 @@ namespace Common.Utilities {
 		
 		//not really efficiently, but it's only for
 		//performance impact estimation
-		static private string TAPS="\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t";
+		static private string TABS="\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t\t";
 		
 		private string s="";
 		public List<Exception> exceptions=new List<Exception>();
@@ -76,7 +74,6 @@ namespace Common.Utilities {
 					writeLineImpl("Start at:           "+DateTime.Now.ToLocalTime().ToLongDateString()+
 						" "+DateTime.Now.ToLocalTime().ToLongTimeString());
 					writeLineImpl("Logfile Properties: flushEachLine=" +flushEachLine+" timestamp="+timeStamp);
-					Version version = Assembly.GetExecutingAssembly().GetName().Version;
 					writeLineImpl("OS Version:         "+Environment.OSVersion);
 					writeLineImpl(".NET Version:       "+Environment.Version);
 					writeLineImpl("Machine Name:       "+Environment.MachineName);
@@ -229,7 +226,7 @@ namespace Common.Utilities {
 				// look at the static line way above, too see what does will do
 				// depends on how your compiler converts a Substring in memory
 				int complement=15-charCount/8;
-				if(complement>0) writeImpl(TAPS.Substring(0, complement));
+				if(complement>0) writeImpl(TABS.Substring(0, complement));
 				writeImpl(" - "+DateTime.Now.Subtract(currentTime));
 			}
 		}
