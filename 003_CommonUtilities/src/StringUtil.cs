@@ -135,7 +135,7 @@ namespace Common.Utilities {
 					// Write out our post header 
 					requestStream.Write(postHeaderBytes, 0, postHeaderBytes.Length); 
 					// Write out the file contents 
-					byte[] buffer = new Byte[checked((uint)Math.Min(65536,(int)fileStream.Length))]; 
+					byte[] buffer = new Byte[Math.Min(65536,(int)fileStream.Length)]; 
 					int bytesRead = 0;
 					while( (bytesRead = fileStream.Read(buffer, 0, buffer.Length)) != 0 ) 
 						requestStream.Write(buffer, 0, bytesRead); 
@@ -143,8 +143,8 @@ namespace Common.Utilities {
 					requestStream.Write(boundaryBytes, 0, boundaryBytes.Length); 
 				} 
 			} 
-			using(WebResponse responce = webrequest.GetResponse()) 
-			using(Stream s = responce.GetResponseStream()) 
+			using(WebResponse response = webrequest.GetResponse()) 
+			using(Stream s = response.GetResponseStream()) 
 			using(StreamReader sr = new StreamReader(s)) 
 				return sr.ReadToEnd(); 
 		} 
