@@ -16,33 +16,33 @@ Public Class Connect
     ''' <summary>
     ''' Each IDTExtensibility2 call is forwarded unchanged to this single instance.
     ''' </summary>
-    Private ic As IntelliAddress.Outlook.ConnectEntry
+    Private connectEntry As IntelliAddress.Outlook.ConnectEntry
 
     Public Sub New()
         ' This is created in the constructor so that every lifecycle callback, OnConnection
         ' included, has a component to forward to.
-        ic = New IntelliAddress.Outlook.ConnectEntry
+        connectEntry = New IntelliAddress.Outlook.ConnectEntry
     End Sub
 
     <CLSCompliant(False)> _
     Public Sub OnConnection(ByVal application As Object, ByVal connectMode As Extensibility.ext_ConnectMode, ByVal addInInst As Object, ByRef custom As System.Array) Implements IDTExtensibility2.OnConnection
-        ic.OnConnection(application, connectMode, addInInst, custom)
+        connectEntry.OnConnection(application, connectMode, addInInst, custom)
     End Sub
 
     Public Sub OnStartupComplete(ByRef custom As System.Array) Implements IDTExtensibility2.OnStartupComplete
-        ic.OnStartupComplete(custom)
+        connectEntry.OnStartupComplete(custom)
     End Sub
 
     Public Sub OnBeginShutdown(ByRef custom As System.Array) Implements IDTExtensibility2.OnBeginShutdown
-        ic.OnBeginShutdown(custom)
+        connectEntry.OnBeginShutdown(custom)
     End Sub
 
     Public Sub OnAddInsUpdate(ByRef custom As System.Array) Implements IDTExtensibility2.OnAddInsUpdate
-        ic.OnAddInsUpdate(custom)
+        connectEntry.OnAddInsUpdate(custom)
     End Sub
 
     <CLSCompliant(False)> _
     Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode, ByRef custom As System.Array) Implements IDTExtensibility2.OnDisconnection
-        ic.OnDisconnection(RemoveMode, custom)
+        connectEntry.OnDisconnection(RemoveMode, custom)
     End Sub
 End Class
